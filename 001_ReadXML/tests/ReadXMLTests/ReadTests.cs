@@ -1,0 +1,117 @@
+using System;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Xml;
+using ReadXML;
+using ReadXML.Logger;
+using ReadXML.Values;
+using Xunit;
+
+namespace ReadXMLTests
+{
+    /// <summary>
+    /// The library as a caller joins it: the app config (ReadXMLTests.dll.config) names the data
+    /// folder and the log. Read.Get is one store for the whole run, so books.xml and staff.xml
+    /// are loaded once here.
+    /// </summary>
+    public class ReadTests
+    {
+        static ReadTests()
+        {
+            string log = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log");
+            if (Directory.Exists(log)) Directory.Delete(log, true); // a log of an earlier run
+            Read.Get.XmlFile("books.xml");
+            Read.Get.XmlFile("staff.xml");
+        }
+
+        private static string LogText()
+        {
+            DateTime now = DateTime.Now;
+            string name = string.Format("1_errors_{0}_{1}_{2}.txt", now.Day, CultureInfo.InvariantCulture.DateTimeFormat.GetAbbreviatedMonthName(now.Month), now.Year);
+            return File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log", name));
+        }
+
+        private static string[] Errors()
+        {
+            return Read.Get.GetAllExceptions.Select(e => e.Message).ToArray();
+        }
+
+        [Fact]
+        public void SearchesByElementNameInOneFileOrInAll()
+        {
+            Assert.Equal("Ledgers", Search.Get.GetInnerTextByXmlElementName("title", "books.xml"));
+            Assert.Equal("<title>Ledgers</title>", Search.Get.GetInnerXmlByXmlElementName("book", "books.xml"));
+            Assert.Equal("Ledgers", Search.Get.GetValueByXmlElementName("#text", "books.xml"));
+            Assert.Equal("Ann", Search.Get.GetInnerTextByXmlElementName("person"));
+
+            xmlvalue copy = Search.Get.GetNodeByXmlElementName("book");
+            Assert.Equal("Ledgers", copy.innerText);
+            Assert.Empty(copy.Attributes);
+            Assert.Empty(copy.Childs);
+            xmlvalue stored = Search.Get.GetNodeByXmlElementNameWithChild("book");
+            Assert.Equal("111", stored.Attributes["isbn"]);
+            Assert.Equal("title", stored.Childs.Single().Name);
+        }
+
+        [Fact]
+        public void AnUnknownFileGivesAnEmptyResultAndIsLogged()
+        {
+            Assert.Equal("", Search.Get.GetInnerTextByXmlElementName("title", "unknown.xml"));
+            Assert.Null(Search.Get.GetNodeByXmlElementName("title", "unknown.xml"));
+            Assert.Contains("Error in searching Xml Element.", LogText());
+        }
+
+        [Fact]
+        public void SearchesByAttributeName()
+        {
+            Assert.Equal("111", Search.Get.GetValueByAttributeName("isbn", "books.xml"));
+            Assert.Equal("clerk", Search.Get.GetValueByAttributeName("role"));
+            Assert.Equal("library", Search.Get.GetNodeByAttributeName("owner").Name);
+            Assert.Equal("", Search.Get.GetValueByAttributeName("none"));
+        }
+
+        [Fact]
+        public void ListsAllNodesAndAllNodesByFile()
+        {
+            var byFile = Search.Get.GetAllNodesWithFiles();
+            Assert.Equal("library", byFile["books.xml"][0].Name);
+            Assert.Equal(new[] { "staff", "person", "#text" }, byFile["staff.xml"].Select(x => x.Name));
+            Assert.Equal(byFile.Values.Sum(nodes => nodes.Count), Search.Get.GetAllNodes().Count);
+        }
+
+        [Fact]
+        public void AMissingOrBadFileIsKeptAndLogged()
+        {
+            Read.Get.XmlFile("missing.xml");
+            Read.Get.XmlFile("broken.xml");
+
+            Assert.Contains("File: missing.xml does not exists.", Errors());
+            Assert.Contains(Read.Get.GetAllExceptions, e => e is XmlException);
+            Assert.False(Search.Get.GetAllNodesWithFiles().ContainsKey("missing.xml"));
+            Assert.False(Search.Get.GetAllNodesWithFiles().ContainsKey("broken.xml"));
+            Assert.Contains("Custom Message :  File: missing.xml does not exist.", LogText());
+            Assert.Contains("Custom Message :  File: broken.xml is not a valid xml/configration file.", LogText());
+        }
+
+        [Fact]
+        public void ARepeatedFileIsKeptAsAnError()
+        {
+            Read.Get.XmlFile("staff.xml");
+
+            Assert.Contains("File: staff.xml had already in xml values.", Errors());
+            Assert.Equal(3, Search.Get.GetAllNodesWithFiles()["staff.xml"].Count);
+        }
+
+        [Fact]
+        public void LogWritesEachExceptionOfTheChainToTheDaysFile()
+        {
+            LogError.Get.Log(new Exception("outer", new Exception("inner")), "while testing");
+
+            string log = LogText();
+            Assert.Contains("Message: outer" + Environment.NewLine, log);
+            Assert.Contains("Message: inner" + Environment.NewLine, log);
+            Assert.Contains("Custom Message :  while testing", log);
+        }
+    }
+}
