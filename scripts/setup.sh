@@ -15,7 +15,7 @@ dotnet build "${1:-All.slnx}"
 standin() {
   local port=${STANDIN_PORT:-8765}
   python3 stubs/server.py "$port" 2>/dev/null &
-  trap "kill $! 2>/dev/null" EXIT
+  trap "kill $! 2>/dev/null || true" EXIT
   export http_proxy=http://127.0.0.1:$port MONO_IOMAP=all
   for _ in $(seq 50); do (: >"/dev/tcp/127.0.0.1/$port") 2>/dev/null && return; sleep 0.1; done
   echo "the stand-in did not start on port $port" >&2
