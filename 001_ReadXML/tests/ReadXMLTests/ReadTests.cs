@@ -90,8 +90,9 @@ namespace ReadXMLTests
             Assert.Contains(Read.Get.GetAllExceptions, e => e is XmlException);
             Assert.False(Search.Get.GetAllNodesWithFiles().ContainsKey("missing.xml"));
             Assert.False(Search.Get.GetAllNodesWithFiles().ContainsKey("broken.xml"));
-            Assert.Contains("Custom Message :  File: missing.xml does not exist.", LogText());
-            Assert.Contains("Custom Message :  File: broken.xml is not a valid xml/configration file.", LogText());
+            string log = LogText();
+            Assert.Contains("Custom Message :  File: missing.xml does not exist.", log);
+            Assert.Contains("Custom Message :  File: broken.xml is not a valid xml/configration file.", log);
         }
 
         [Fact]
