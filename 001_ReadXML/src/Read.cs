@@ -17,7 +17,7 @@ namespace ReadXML
         private static string startconfig = "";
 
         //Xml file container
-        private Dictionary<string, List<xmlvalue>> _xmlfiles = new Dictionary<string, List<xmlvalue>>();
+        private Dictionary<string, List<xmlvalue>> _xmlfiles = new Dictionary<string, List<xmlvalue>>(StringComparer.OrdinalIgnoreCase);
         private List<xmlvalue> _xmls = new List<xmlvalue>();
         private List<Exception> _exceptions = new List<Exception>();
         private xmlvalue _xml = new xmlvalue();
@@ -45,8 +45,8 @@ namespace ReadXML
         }
 
         /// <summary>
-        /// Keys are the file names exactly as passed to XmlFile; Search lowercases its name before
-        /// lookup, so files loaded with capitals are not found there.
+        /// Keys are the file names as passed to XmlFile, matched without regard to case, as Windows
+        /// file names are; Search lowercases its name before lookup.
         /// </summary>
         internal Dictionary<string, List<xmlvalue>> XmlFiles
         {
@@ -82,115 +82,119 @@ namespace ReadXML
         //method to load and read xml file
         public void XmlFile(string xmlfile)
         {
-            //new create exception object
-            Exception _exc;
-
-            #region Read XML file with full name and read all nodes.
-            var _f = xmlfile;
-            //read xml file
-            string _filename = AppDomain.CurrentDomain.BaseDirectory + StartReadXmlConfig.readfolder + "\\" + xmlfile;
-
-            //check if file exist
-            try
+            // One file at a time: the fields below and the stores are shared by every caller.
+            lock (_lockPad)
             {
-                // A missing file is recorded but not returned on; Load below then fails and
-                // records a second error for it.
-                bool _isFileLocal = File.Exists(_filename);
+                //new create exception object
+                Exception _exc;
 
-                //if file does not exist
-                if (!_isFileLocal)
+                #region Read XML file with full name and read all nodes.
+                var _f = xmlfile;
+                //read xml file
+                string _filename = AppDomain.CurrentDomain.BaseDirectory + StartReadXmlConfig.readfolder + "\\" + xmlfile;
+
+                //check if file exist
+                try
                 {
-                    _exc = new Exception(String.Format("File: {0} does not exists.", _f));
+                    // A missing file is recorded and logged once, and nothing more is read.
+                    bool _isFileLocal = File.Exists(_filename);
+
+                    //if file does not exist
+                    if (!_isFileLocal)
+                    {
+                        _exc = new Exception(String.Format("File: {0} does not exists.", _f));
+                        _exceptions.Add(_exc);
+                        Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " does not exist.");
+                        return;
+                    }//end of ig
+                }//end of try
+                catch (Exception _ex)
+                {
+                    _exc = _ex;
                     _exceptions.Add(_exc);
-                    Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " does not exist.");
-                }//end of ig
-            }//end of try
-            catch (Exception _ex)
-            {
-                _exc = _ex;
-                _exceptions.Add(_exc);
-            }//end of catch
+                }//end of catch
 
-            //read xml contents
-            XmlDocument _xmldoc = new XmlDocument();
-            // Clearing the resolver stops the document from fetching external DTDs or entities
-            // while loading.
-            _xmldoc.XmlResolver = null;
+                //read xml contents
+                XmlDocument _xmldoc = new XmlDocument();
+                // Clearing the resolver stops the document from fetching external DTDs or entities
+                // while loading.
+                _xmldoc.XmlResolver = null;
 
-            try
-            {
-                _xmldoc.Load(_filename);
-            }//end of try
-            catch (Exception _ex)
-            {
-                _exc = _ex;
-                _exceptions.Add(_exc);
-                Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " is not a valid xml/configration file.");
-            }//end of catch
-
-            //check if xml file had already be inserted
-            var addfile = true;
-            // A repeated name is recorded here, and the later Add throws on the duplicate key, so
-            // the first load's nodes are kept and the error is logged twice.
-            if (_xmlfiles.ContainsKey(_f))
-            {
-                addfile = false;
-            }//end of if
-
-            if (!addfile)
-            {
-                _exc = new Exception(String.Format("File: {0} had already in xml values.", _f));
-                _exceptions.Add(_exc);
-                Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " had already in xml values.");
-            }//end of if
-
-            //read file values
-            try
-            {
-                //reading xmls value
-                _xml = new xmlvalue();
-                // If Load failed the document has no root, so this throws and the catch below
-                // records it; nothing is added for that file.
-                _xml.Name = _xmldoc.DocumentElement.Name;
-                // An element's Value is always null in System.Xml; the text lives in innerText.
-                _xml.Value = _xmldoc.DocumentElement.Value;
-                _xml.innerText = _xmldoc.InnerText;
-                _xml.innerXml = _xmldoc.InnerXml;
-
-                //reading document element attributes
-                if (_xmldoc.DocumentElement.HasAttributes)
+                try
                 {
-                    foreach (XmlAttribute _attribute in _xmldoc.DocumentElement.Attributes)
-                    {
-                        _xml.AddAttribute(_attribute.Name, _attribute.Value);
-                    }
-                }//end of attributes add
-
-                //reading document element childs
-                if (_xmldoc.DocumentElement.HasChildNodes)
+                    _xmldoc.Load(_filename);
+                }//end of try
+                catch (Exception _ex)
                 {
-                    foreach (XmlNode xmlnode in _xmldoc.DocumentElement.ChildNodes)
+                    _exc = _ex;
+                    _exceptions.Add(_exc);
+                    Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " is not a valid xml/configration file.");
+                }//end of catch
+
+                //check if xml file had already be inserted
+                var addfile = true;
+                // A repeated name is recorded here, and the later Add throws on the duplicate key, so
+                // the first load's nodes are kept and the error is logged twice.
+                if (_xmlfiles.ContainsKey(_f))
+                {
+                    addfile = false;
+                }//end of if
+
+                if (!addfile)
+                {
+                    _exc = new Exception(String.Format("File: {0} had already in xml values.", _f));
+                    _exceptions.Add(_exc);
+                    Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " had already in xml values.");
+                }//end of if
+
+                //read file values
+                try
+                {
+                    //reading xmls value
+                    _xml = new xmlvalue();
+                    // If Load failed the document has no root, so this throws and the catch below
+                    // records it; nothing is added for that file.
+                    _xml.Name = _xmldoc.DocumentElement.Name;
+                    // An element's Value is always null in System.Xml; the text lives in innerText.
+                    _xml.Value = _xmldoc.DocumentElement.Value;
+                    _xml.innerText = _xmldoc.InnerText;
+                    _xml.innerXml = _xmldoc.InnerXml;
+
+                    //reading document element attributes
+                    if (_xmldoc.DocumentElement.HasAttributes)
                     {
-                        _xml.AddChild(AddNodes(xmlnode));
-                    }
-                }//end of childs attributes
+                        foreach (XmlAttribute _attribute in _xmldoc.DocumentElement.Attributes)
+                        {
+                            _xml.AddAttribute(_attribute.Name, _attribute.Value);
+                        }
+                    }//end of attributes add
 
-                // _xmls and _xml are shared fields, so two XmlFile calls at once can mix their
-                // nodes.
-                _xmls = new List<xmlvalue>();
-                MakeXmlList();
+                    //reading document element childs
+                    if (_xmldoc.DocumentElement.HasChildNodes)
+                    {
+                        foreach (XmlNode xmlnode in _xmldoc.DocumentElement.ChildNodes)
+                        {
+                            _xml.AddChild(AddNodes(xmlnode));
+                        }
+                    }//end of childs attributes
 
-                //add xml to container
-                _xmlfiles.Add(_f, _xmls);
-            }//end of try
-            catch (Exception _ex)
-            {
-                _exc = _ex;
-                _exceptions.Add(_exc);
-                Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " error. Please review stacktrace.");
-            }//end of catch
+                    // _xmls and _xml are shared fields; the lock keeps two XmlFile calls from mixing
+                    // their nodes.
+                    _xmls = new List<xmlvalue>();
+                    MakeXmlList();
 
-            #endregion Read XML file with full name and read all nodes
+                    //add xml to container
+                    _xmlfiles.Add(_f, _xmls);
+                }//end of try
+                catch (Exception _ex)
+                {
+                    _exc = _ex;
+                    _exceptions.Add(_exc);
+                    Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " error. Please review stacktrace.");
+                }//end of catch
+
+                #endregion Read XML file with full name and read all nodes
+            }//end of lock
 
         }//end of XmlFile()
 

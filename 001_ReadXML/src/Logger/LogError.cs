@@ -25,8 +25,7 @@ namespace ReadXML.Logger
         {
             get
             {
-                // Only creation of the instance is locked; Log itself takes no lock, so concurrent
-                // calls can race on the same file.
+                // Log takes the same lock around its file work, so concurrent calls write in turn.
                 lock (lockPad)
                 {
                     if (instance == null)
@@ -70,27 +69,30 @@ namespace ReadXML.Logger
             //add end border for the log message
             _sb.Append("=================================================================================================");
 
-            //Forcefull all logs to file with the limit defined
-            string _err_file = GetFileName();
-
-            #region Create File defined in config in ReadXML.Logger.Configuration.XmlLoggerConfiguration
-            //this creates the file if it does not exist
-            using (FileStream _fs = new FileStream(StartLogConfig.logfilepath + "\\" + _err_file, FileMode.OpenOrCreate, FileAccess.ReadWrite))
+            lock (lockPad)
             {
-                // Only ensures the file exists; the append below would also create it.
-                _fs.Close();
-            }//end of using
-            #endregion
+                //Forcefull all logs to file with the limit defined
+                string _err_file = GetFileName();
 
-            #region Write to File defined in config in ReadXML.Logger.Configuration.XmlLoggerConfiguration
-            //write additional exception to the file defined by the user.
-            using (StreamWriter _sw = new StreamWriter(StartLogConfig.logfilepath + "\\" + _err_file, true))
-            {
-                _sw.WriteLine(_sb.ToString());
-                _sw.Flush();
-                _sw.Close();
-            }//end of using
-            #endregion
+                #region Create File defined in config in ReadXML.Logger.Configuration.XmlLoggerConfiguration
+                //this creates the file if it does not exist
+                using (FileStream _fs = new FileStream(StartLogConfig.logfilepath + "\\" + _err_file, FileMode.OpenOrCreate, FileAccess.ReadWrite))
+                {
+                    // Only ensures the file exists; the append below would also create it.
+                    _fs.Close();
+                }//end of using
+                #endregion
+
+                #region Write to File defined in config in ReadXML.Logger.Configuration.XmlLoggerConfiguration
+                //write additional exception to the file defined by the user.
+                using (StreamWriter _sw = new StreamWriter(StartLogConfig.logfilepath + "\\" + _err_file, true))
+                {
+                    _sw.WriteLine(_sb.ToString());
+                    _sw.Flush();
+                    _sw.Close();
+                }//end of using
+                #endregion
+            }//end of lock
         }//end of Log()
 
         /// <summary>
@@ -124,39 +126,36 @@ namespace ReadXML.Logger
             {
                 //get the month and add it to file name
                 var dateTimeFormat = new DateTimeFormatInfo();
-                // With file "logs.txt" on 5 March 2024 this gives "logs_5_Mar_2024.txt". The name
-                // must contain a dot, or Split('.')[1] throws, and anything after a second dot is
-                // dropped.
+                // With file "logs.txt" on 5 March 2024 this gives "logs_5_Mar_2024.txt"; the date
+                // goes before the last extension, and a name without one gets none.
                 _filename =
-                    _filename.Split('.')[0] +
+                    Path.GetFileNameWithoutExtension(_filename) +
                     "_" +
                     DateTime.Now.Day +
                     "_" +
                     dateTimeFormat.GetAbbreviatedMonthName(DateTime.Now.Month) +
                     "_" +
                     DateTime.Now.Year +
-                    "." +
-                    _filename.Split('.')[1];
+                    Path.GetExtension(_filename);
             }//end of if
 
             //if roll daily then maintain
             //the count of number of logs file sequentially
             if (StartLogConfig.rolldaily)
             {
-                // Numbering always starts from "1_", and the increment below reads only that file,
-                // so it can reach "2_" at most and never looks further.
+                // Numbering starts from "1_" and moves on past every file that is over the limit.
                 _filename = "1_" + _filename; //default first file name
 
-                // A missing file makes Length throw; the empty catch then keeps the "1_" name,
-                // which is what a new day needs.
+                // A missing file makes Length throw; the empty catch then keeps the name reached,
+                // "1_" on a new day.
                 try
                 {
                     //read the file info and get the file size
                     FileInfo _fileinfo = new FileInfo(StartLogConfig.logfilepath + "\\" + _filename);
                     long _size = _fileinfo.Length;
 
-                    //if file size in MB is greater than file size defined in configuration file
-                    if ((_size / 1024) / 1024 > StartLogConfig.filesize)
+                    //while file size is greater than file size in MB defined in configuration file
+                    while (_size > StartLogConfig.filesize * 1024L * 1024L)
                     {
                         //incremenmt number of filecount by one and recreate new sequential file
                         int _fileCount = Convert.ToInt16(_filename.Split('_')[0]); //reading count number from file name
@@ -173,6 +172,7 @@ namespace ReadXML.Logger
                         // Joining and trimming restores the original underscores, e.g.
                         // "1_logs_5_Mar_2024.txt" becomes "2_logs_5_Mar_2024.txt".
                         _filename = sb_filename.ToString().TrimEnd('_'); //since we are just incrementing file count number then remove the last character (underscore)
+                        _size = new FileInfo(StartLogConfig.logfilepath + "\\" + _filename).Length; //size of the next file
                     }
                 }//end of try
                 catch

@@ -25,7 +25,7 @@ namespace ReadXml
             }
         }
 
-        private Dictionary<String, List<xmlvalue>> _xmlfiles = new Dictionary<string, List<xmlvalue>>();
+        private Dictionary<String, List<xmlvalue>> _xmlfiles = new Dictionary<string, List<xmlvalue>>(StringComparer.OrdinalIgnoreCase);
         internal Dictionary<String, List<xmlvalue>> XmlFiles
         {
             get { return _xmlfiles; }
@@ -63,97 +63,101 @@ namespace ReadXml
         private xmlvalue _xml = new xmlvalue();
         public void XmlFile(String xmlfile)
         {
-            // The key is the text after the last backslash, so "C:\data\app.xml" becomes
-            // "app.xml". Files with the same name in different folders share one key.
-            String filename = xmlfile.Split('\\')[xmlfile.Split('\\').Length - 1];
-
-            try
+            // One file at a time: the fields below and the stores are shared by every caller.
+            lock (_lockPad)
             {
-                if (!File.Exists(xmlfile))
-                {
-                    Exception exp = new Exception(String.Format("File: {0} does not exists.", filename));
-                    _exceptions.Add(exp);
-                    throw exp;
-                }
-            }
-            catch (Exception exc)
-            {
-                _exceptions.Add(exc);
-                throw exc;
-            }
-
-            XmlDocument xmldoc = new XmlDocument();
-            // With no resolver, external DTDs and entities are not fetched while loading.
-            xmldoc.XmlResolver = null;
-            try
-            {
-                xmldoc.Load(xmlfile);
-            }
-            catch (Exception exc)
-            {
-                _exceptions.Add(exc);
-                throw exc;
-            }
-
-            bool isaddxml = true;
-            // The duplicate check runs only after the file has parsed. A rejected file leaves
-            // _xmlfiles unchanged.
-            if (_xmlfiles.ContainsKey(filename))
-            {
-                isaddxml = false;
-            }
-
-            if (isaddxml == false)
-            {
-                Exception exp = new Exception(String.Format("File: {0} had already in xml values.", filename));
-                _exceptions.Add(exp);
-                throw exp;
-            }
+                // The key is the text after the last backslash, so "C:\data\app.xml" becomes
+                // "app.xml", matched without regard to case. Files with the same name in different
+                // folders share one key.
+                String filename = xmlfile.Split('\\')[xmlfile.Split('\\').Length - 1];
 
                 try
                 {
-                    // _xml is reset on every call, so it only ever holds the root of the most
-                    // recently loaded file.
-                    _xml = new xmlvalue();
-                    _xml.Name = xmldoc.DocumentElement.Name;
-                    _xml.Value = xmldoc.DocumentElement.Value;
-                    // Inner text and XML come from the whole document, not just the root element.
-                    _xml.innerText = xmldoc.InnerText;
-                    _xml.innerXml = xmldoc.InnerXml;
-
-                    if (xmldoc.DocumentElement.HasAttributes)
+                    if (!File.Exists(xmlfile))
                     {
-                        foreach (XmlAttribute at in xmldoc.DocumentElement.Attributes)
-                        {
-                            _xml.AddAttribute(at.Name, at.Value);
-                        }
+                        Exception exp = new Exception(String.Format("File: {0} does not exists.", filename));
+                        throw exp;
                     }
-
-                    if (xmldoc.DocumentElement.HasChildNodes)
-                    {
-                        foreach (XmlNode node in xmldoc.DocumentElement.ChildNodes)
-                        {
-                            _xml.AddChild(AddNodes(node));
-                        }
-                    }
-
-                    // A fresh list is needed so that the list stored under the previous file name
-                    // is not appended to.
-                    _xmls = new List<xmlvalue>();
-
-                    // This flattens the tree depth-first with the parent before its children, root
-                    // first. Searches return the first match in this order.
-                    MakeXmlList();
-
-                    // The entry is added only after the tree is fully built, so a failure part-way
-                    // stores nothing for this file.
-                    _xmlfiles.Add(filename, _xmls);
                 }
                 catch (Exception exc)
                 {
                     _exceptions.Add(exc);
                     throw exc;
                 }
+
+                XmlDocument xmldoc = new XmlDocument();
+                // With no resolver, external DTDs and entities are not fetched while loading.
+                xmldoc.XmlResolver = null;
+                try
+                {
+                    xmldoc.Load(xmlfile);
+                }
+                catch (Exception exc)
+                {
+                    _exceptions.Add(exc);
+                    throw exc;
+                }
+
+                bool isaddxml = true;
+                // The duplicate check runs only after the file has parsed. A rejected file leaves
+                // _xmlfiles unchanged.
+                if (_xmlfiles.ContainsKey(filename))
+                {
+                    isaddxml = false;
+                }
+
+                if (isaddxml == false)
+                {
+                    Exception exp = new Exception(String.Format("File: {0} had already in xml values.", filename));
+                    _exceptions.Add(exp);
+                    throw exp;
+                }
+
+                    try
+                    {
+                        // _xml is reset on every call, so it only ever holds the root of the most
+                        // recently loaded file; the lock keeps two calls from sharing it.
+                        _xml = new xmlvalue();
+                        _xml.Name = xmldoc.DocumentElement.Name;
+                        _xml.Value = xmldoc.DocumentElement.Value;
+                        // Inner text and XML come from the whole document, not just the root element.
+                        _xml.innerText = xmldoc.InnerText;
+                        _xml.innerXml = xmldoc.InnerXml;
+
+                        if (xmldoc.DocumentElement.HasAttributes)
+                        {
+                            foreach (XmlAttribute at in xmldoc.DocumentElement.Attributes)
+                            {
+                                _xml.AddAttribute(at.Name, at.Value);
+                            }
+                        }
+
+                        if (xmldoc.DocumentElement.HasChildNodes)
+                        {
+                            foreach (XmlNode node in xmldoc.DocumentElement.ChildNodes)
+                            {
+                                _xml.AddChild(AddNodes(node));
+                            }
+                        }
+
+                        // A fresh list is needed so that the list stored under the previous file name
+                        // is not appended to.
+                        _xmls = new List<xmlvalue>();
+
+                        // This flattens the tree depth-first with the parent before its children, root
+                        // first. Searches return the first match in this order.
+                        MakeXmlList();
+
+                        // The entry is added only after the tree is fully built, so a failure part-way
+                        // stores nothing for this file.
+                        _xmlfiles.Add(filename, _xmls);
+                    }
+                    catch (Exception exc)
+                    {
+                        _exceptions.Add(exc);
+                        throw exc;
+                    }
+            }
         }
 
         private void MakeXmlList()
@@ -282,8 +286,8 @@ namespace ReadXml.Values
 
         /// <summary>
         /// A null or empty filename searches every loaded file. Otherwise the name is lowercased
-        /// and must be an exact key, or the indexer throws KeyNotFoundException. Name matching is
-        /// case-sensitive.
+        /// and must be a loaded file's name in any case, or the indexer throws
+        /// KeyNotFoundException. Name matching is case-sensitive.
         /// </summary>
         private xmlvalue GetXmlElement(String name,string filename)
         {

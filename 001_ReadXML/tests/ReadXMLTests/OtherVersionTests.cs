@@ -26,6 +26,8 @@ namespace ReadXMLTests
             Assert.Equal("Ledgers", Search.Get.GetInnerTextByXmlElementName("title", "books.xml"));
             Assert.Equal("city", Search.Get.GetValueByAttributeName("owner", "books.xml"));
             Assert.Equal(Search.Get.GetAllNodesWithFiles()["books.xml"].Count, Search.Get.GetAllNodes().Count);
+            Read.Get.XmlFile(DataFile("Staff.xml"));
+            Assert.Equal("Ann", Search.Get.GetInnerTextByXmlElementName("person", "Staff.xml"));
 
             Exception repeated = Assert.Throws<Exception>(() => Read.Get.XmlFile(DataFile("books.xml")));
             Assert.Equal("File: books.xml had already in xml values.", repeated.Message);

@@ -12,7 +12,7 @@ namespace ReadXMLTests
 {
     /// <summary>
     /// The library as a caller joins it: the app config (ReadXMLTests.dll.config) names the data
-    /// folder and the log. Read.Get is one store for the whole run, so books.xml and staff.xml
+    /// folder and the log. Read.Get is one store for the whole run, so books.xml and Staff.xml
     /// are loaded once here.
     /// </summary>
     public class ReadTests
@@ -22,14 +22,20 @@ namespace ReadXMLTests
             string log = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log");
             if (Directory.Exists(log)) Directory.Delete(log, true); // a log of an earlier run
             Read.Get.XmlFile("books.xml");
-            Read.Get.XmlFile("staff.xml");
+            Read.Get.XmlFile("Staff.xml");
         }
 
-        private static string LogText()
+        private static string LogPath(int number)
         {
             DateTime now = DateTime.Now;
-            string name = string.Format("1_errors_{0}_{1}_{2}.txt", now.Day, CultureInfo.InvariantCulture.DateTimeFormat.GetAbbreviatedMonthName(now.Month), now.Year);
-            return File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log", name));
+            string name = string.Format("{0}_errors_{1}_{2}_{3}.txt", number, now.Day, CultureInfo.InvariantCulture.DateTimeFormat.GetAbbreviatedMonthName(now.Month), now.Year);
+            return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log", name);
+        }
+
+        /// <summary>The day's log, over all its numbered files.</summary>
+        private static string LogText()
+        {
+            return string.Concat(Directory.GetFiles(Path.GetDirectoryName(LogPath(1))).Select(File.ReadAllText));
         }
 
         private static string[] Errors()
@@ -44,6 +50,7 @@ namespace ReadXMLTests
             Assert.Equal("<title>Ledgers</title>", Search.Get.GetInnerXmlByXmlElementName("book", "books.xml"));
             Assert.Equal("Ledgers", Search.Get.GetValueByXmlElementName("#text", "books.xml"));
             Assert.Equal("Ann", Search.Get.GetInnerTextByXmlElementName("person"));
+            Assert.Equal("Ann", Search.Get.GetInnerTextByXmlElementName("person", "Staff.xml"));
 
             xmlvalue copy = Search.Get.GetNodeByXmlElementName("book");
             Assert.Equal("Ledgers", copy.innerText);
@@ -76,7 +83,7 @@ namespace ReadXMLTests
         {
             var byFile = Search.Get.GetAllNodesWithFiles();
             Assert.Equal("library", byFile["books.xml"][0].Name);
-            Assert.Equal(new[] { "staff", "person", "#text" }, byFile["staff.xml"].Select(x => x.Name));
+            Assert.Equal(new[] { "staff", "person", "#text" }, byFile["Staff.xml"].Select(x => x.Name));
             Assert.Equal(byFile.Values.Sum(nodes => nodes.Count), Search.Get.GetAllNodes().Count);
         }
 
@@ -98,10 +105,10 @@ namespace ReadXMLTests
         [Fact]
         public void ARepeatedFileIsKeptAsAnError()
         {
-            Read.Get.XmlFile("staff.xml");
+            Read.Get.XmlFile("Staff.xml");
 
-            Assert.Contains("File: staff.xml had already in xml values.", Errors());
-            Assert.Equal(3, Search.Get.GetAllNodesWithFiles()["staff.xml"].Count);
+            Assert.Contains("File: Staff.xml had already in xml values.", Errors());
+            Assert.Equal(3, Search.Get.GetAllNodesWithFiles()["Staff.xml"].Count);
         }
 
         [Fact]
@@ -113,6 +120,13 @@ namespace ReadXMLTests
             Assert.Contains("Message: outer" + Environment.NewLine, log);
             Assert.Contains("Message: inner" + Environment.NewLine, log);
             Assert.Contains("Custom Message :  while testing", log);
+
+            File.AppendAllText(LogPath(1), new string('x', 2 * 1024 * 1024));
+            LogError.Get.Log(new Exception("second file"), null);
+            File.AppendAllText(LogPath(2), new string('x', 2 * 1024 * 1024));
+            LogError.Get.Log(new Exception("third file"), null);
+            Assert.Contains("Message: third file", File.ReadAllText(LogPath(3)));
+            Assert.DoesNotContain("third file", File.ReadAllText(LogPath(2)));
         }
     }
 }
