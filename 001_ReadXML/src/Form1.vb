@@ -49,7 +49,7 @@ Public Class Form1
                     For Each oDisclosureNode As Xml.XmlNode In oDisclosureNodes
                         Dim oTreeViewSubNode As TreeNode = New TreeNode
                         oTreeViewSubNode.Text = oDisclosureNode.SelectSingleNode("@label").InnerText
-                        oTreeViewSubNode.ImageIndex = 0
+                        oTreeViewSubNode.ImageIndex = 1
                         oTreeViewSubNode.NodeFont = New Font("Arial", 8, FontStyle.Regular)
                         TreeView.Refresh()
                         oTreeViewSubNode.Tag = oDisclosureNode
@@ -200,6 +200,9 @@ Public Class Form1
         nsmgr.AddNamespace("rpart", "http://reporting-models.example/2016/conceptual-model/rparts")
         Dim strXpath As String = "//link:referenceLink[link:loc/@xlink:href='disclosures.xsd#" & Replace(cntSelectedElementName.Text, ":", "_") & "']"
         Dim oReferenceNodes As Xml.XmlNodeList = WebDocument.SelectNodes(strXpath, nsmgr)
+        ' A disclosure with no exemplars shows none, not the previous disclosure's.
+        cntExemplarsListView.Items.Clear()
+        WebBrowser.Navigate("about:blank")
         For Each oReferenceNode As Xml.XmlNode In oReferenceNodes
             ' The label first shows the list file's URL and is then replaced by each matching
             ' link, with trailing line breaks that OpenWebLink trims.

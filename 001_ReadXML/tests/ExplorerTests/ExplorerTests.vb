@@ -67,6 +67,10 @@ Public Class ExplorerTests
             Assert.Equal({"5493000EXAMPLE000001", "Northwind Retail Corp.", "Tagger 2.0", "http://filings.example/5493000EXAMPLE000001/instance.xml", "1",
                           "http://northwind.example/role/StatementOfFinancialPosition", "http://filings.example/5493000EXAMPLE000001/R2.htm"},
                          exemplars.Items(1).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Take(7).Select(Function(s) s.Text))
+            Dim tree = Find(Of TreeView)(form, "TreeView")
+            tree.SelectedNode = tree.Nodes(0).Nodes(1).Nodes(0).Nodes(0)
+            Assert.Equal("disclosures:InventoryComponents", Find(Of TextBox)(form, "cntSelectedElementName").Text)
+            Assert.Empty(exemplars.Items)
         End Using
     End Sub
 
