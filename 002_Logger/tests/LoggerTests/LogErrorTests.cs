@@ -1,6 +1,8 @@
 using System;
 using System.Globalization;
 using System.IO;
+using System.Linq;
+using System.Threading.Tasks;
 using ReadXml.Logger;
 using Xunit;
 
@@ -22,10 +24,25 @@ namespace LoggerTests
             Assert.Contains("Message: inner" + Environment.NewLine, first);
             Assert.Contains("Custom Message :  first", first);
 
-            File.AppendAllText(Path.Combine(folder, "1_" + day), new string('x', 1024 * 1024));
+            File.AppendAllText(Path.Combine(folder, "1_" + day), new string('x', 2 * 1024 * 1024));
             LogError.Get.Log(new Exception("later"), "second");
             Assert.Contains("Message: later", File.ReadAllText(Path.Combine(folder, "2_" + day)));
             Assert.DoesNotContain("later", File.ReadAllText(Path.Combine(folder, "1_" + day)));
+
+            File.AppendAllText(Path.Combine(folder, "2_" + day), new string('x', 2 * 1024 * 1024));
+            LogError.Get.Log(new Exception("third"), "third");
+            Assert.Contains("Message: third", File.ReadAllText(Path.Combine(folder, "3_" + day)));
+            Assert.DoesNotContain("third", File.ReadAllText(Path.Combine(folder, "2_" + day)));
+        }
+
+        [Fact]
+        public void LogsFromManyThreadsAtOnceAreAllWritten()
+        {
+            Parallel.For(0, 200, i => LogError.Get.Log(new Exception("parallel"), null));
+
+            string folder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "log");
+            string log = string.Concat(Directory.GetFiles(folder).Select(File.ReadAllText));
+            Assert.Equal(200, log.Split(new[] { "Message: parallel" }, StringSplitOptions.None).Length - 1);
         }
     }
 }

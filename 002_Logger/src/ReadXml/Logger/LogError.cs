@@ -22,8 +22,8 @@ namespace ReadXml.Logger
         {
             get
             {
-                // Locks the whole getter so concurrent first calls create one instance; Log itself
-                // takes no lock, so parallel writes may collide on the file.
+                // Locks the whole getter so concurrent first calls create one instance; Log takes
+                // the same lock around its file work, so parallel writes go in turn.
                 lock (lockPad)
                 {
                     if (instance == null)
@@ -59,22 +59,25 @@ namespace ReadXml.Logger
 
             mainMessage.Append("=================================================================================================");
 
-            string realLogfile = GetFileName();
-            // Creates the file if missing so the append below has a target; the handle is released
-            // before the writer opens it.
-            using (new FileStream(
-                StartLogConfig.logfilepath + @"\" + realLogfile,
-                 FileMode.OpenOrCreate,
-                 FileAccess.ReadWrite
-            ))
-            { }
-
-            /// Writting log to the file that has been dynamically created.
-            using (StreamWriter logWriter = new StreamWriter(StartLogConfig.logfilepath + @"\" + realLogfile, true))
+            lock (lockPad)
             {
-                logWriter.WriteLine(mainMessage.ToString());
-                logWriter.Flush();
-                logWriter.Close();
+                string realLogfile = GetFileName();
+                // Creates the file if missing so the append below has a target; the handle is released
+                // before the writer opens it.
+                using (new FileStream(
+                    StartLogConfig.logfilepath + @"\" + realLogfile,
+                     FileMode.OpenOrCreate,
+                     FileAccess.ReadWrite
+                ))
+                { }
+
+                /// Writting log to the file that has been dynamically created.
+                using (StreamWriter logWriter = new StreamWriter(StartLogConfig.logfilepath + @"\" + realLogfile, true))
+                {
+                    logWriter.WriteLine(mainMessage.ToString());
+                    logWriter.Flush();
+                    logWriter.Close();
+                }
             }
         }
 
@@ -96,17 +99,16 @@ namespace ReadXml.Logger
             if (StartLogConfig.rolldaily)
             {
                 DateTimeFormatInfo mfi = new DateTimeFormatInfo();
-                // Assumes exactly one dot in the configured name; "app.log.txt" keeps only "txt"
-                // and loses "log", and a name without a dot throws IndexOutOfRange.
-                _logfile = _logfile.Split('.')[0]
+                // The date goes before the last extension: "app.log.txt" gives
+                // "app.log_5_Mar_2024.txt", and a name without one gets none.
+                _logfile = Path.GetFileNameWithoutExtension(_logfile)
                              + "_"
                              + DateTime.Now.Day
                              + "_"
                              + mfi.GetAbbreviatedMonthName(DateTime.Now.Month)
                              + "_"
                              + DateTime.Now.Year
-                             + "."
-                             + _logfile.Split('.')[1];
+                             + Path.GetExtension(_logfile);
             }
 
             if (StartLogConfig.rolldaily)
@@ -120,13 +122,11 @@ namespace ReadXml.Logger
                     FileInfo _fi = new FileInfo(StartLogConfig.logfilepath + @"\" + _logfile);
                     long _filesize = _fi.Length;
 
-                    // Integer division floors to whole megabytes: with filesize 1, a 1.9 MB file
-                    // gives 1 and does not roll; only 2 MB or more does.
-                    if ((_filesize / 1024 / 1024) > StartLogConfig.filesize)
+                    // The limit is in megabytes: with filesize 1, a file over 1 MB rolls. Each full
+                    // file moves the number on, until a missing one (Length throws) or one under
+                    // the limit.
+                    while (_filesize > StartLogConfig.filesize * 1024L * 1024L)
                     {
-                        // Only ever checks file "1_"; after rolling to "2_", later calls recompute
-                        // "1_", see it is still oversized and return "2_" again, so the counter
-                        // never exceeds 2.
                         int _number = Convert.ToInt16(_logfile.Split('_')[0]);
                         _number++;
                         List<string> dt = _logfile.Split('_').ToList();
@@ -141,6 +141,7 @@ namespace ReadXml.Logger
                         }
 
                         _logfile = sb.ToString().TrimEnd('_');
+                        _filesize = new FileInfo(StartLogConfig.logfilepath + @"\" + _logfile).Length;
                     }
                 }
                 catch

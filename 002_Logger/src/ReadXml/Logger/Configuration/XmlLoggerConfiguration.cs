@@ -47,7 +47,7 @@ namespace ReadXml.Logger.Configuration
         }
 
         /// <summary>
-        /// Compared against whole megabytes in LogError.GetFileName, not kilobytes, so the default
+        /// Read as megabytes in LogError.GetFileName, not kilobytes, so the default
         /// 1024 allows roughly 1 GB per file.
         /// </summary>
         [ConfigurationProperty("filesize", DefaultValue = 1024, IsRequired = true)]
