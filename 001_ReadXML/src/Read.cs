@@ -89,7 +89,6 @@ namespace ReadXML
                 Exception _exc;
 
                 #region Read XML file with full name and read all nodes.
-                var _f = xmlfile;
                 //read xml file
                 string _filename = AppDomain.CurrentDomain.BaseDirectory + StartReadXmlConfig.readfolder + "\\" + xmlfile;
 
@@ -97,21 +96,18 @@ namespace ReadXML
                 try
                 {
                     // A missing file is recorded and logged once, and nothing more is read.
-                    bool _isFileLocal = File.Exists(_filename);
-
                     //if file does not exist
-                    if (!_isFileLocal)
+                    if (!File.Exists(_filename))
                     {
-                        _exc = new Exception(String.Format("File: {0} does not exists.", _f));
+                        _exc = new Exception(String.Format("File: {0} does not exists.", xmlfile));
                         _exceptions.Add(_exc);
                         Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " does not exist.");
                         return;
-                    }//end of ig
+                    }//end of if
                 }//end of try
                 catch (Exception _ex)
                 {
-                    _exc = _ex;
-                    _exceptions.Add(_exc);
+                    _exceptions.Add(_ex);
                 }//end of catch
 
                 //read xml contents
@@ -126,23 +122,16 @@ namespace ReadXML
                 }//end of try
                 catch (Exception _ex)
                 {
-                    _exc = _ex;
-                    _exceptions.Add(_exc);
-                    Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " is not a valid xml/configration file.");
+                    _exceptions.Add(_ex);
+                    Logger.LogError.Get.Log(_ex, "File: " + xmlfile + " is not a valid xml/configration file.");
                 }//end of catch
 
                 //check if xml file had already be inserted
-                var addfile = true;
                 // A repeated name is recorded here, and the later Add throws on the duplicate key, so
                 // the first load's nodes are kept and the error is logged twice.
-                if (_xmlfiles.ContainsKey(_f))
+                if (_xmlfiles.ContainsKey(xmlfile))
                 {
-                    addfile = false;
-                }//end of if
-
-                if (!addfile)
-                {
-                    _exc = new Exception(String.Format("File: {0} had already in xml values.", _f));
+                    _exc = new Exception(String.Format("File: {0} had already in xml values.", xmlfile));
                     _exceptions.Add(_exc);
                     Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " had already in xml values.");
                 }//end of if
@@ -184,13 +173,12 @@ namespace ReadXML
                     MakeXmlList();
 
                     //add xml to container
-                    _xmlfiles.Add(_f, _xmls);
+                    _xmlfiles.Add(xmlfile, _xmls);
                 }//end of try
                 catch (Exception _ex)
                 {
-                    _exc = _ex;
-                    _exceptions.Add(_exc);
-                    Logger.LogError.Get.Log(_exc, "File: " + xmlfile + " error. Please review stacktrace.");
+                    _exceptions.Add(_ex);
+                    Logger.LogError.Get.Log(_ex, "File: " + xmlfile + " error. Please review stacktrace.");
                 }//end of catch
 
                 #endregion Read XML file with full name and read all nodes
@@ -270,6 +258,6 @@ namespace ReadXML
         public virtual string Message { get; set; }
         public virtual string Source { get; set; }
         public virtual string StackTrace { get; set; }
-    }//end of ReadException
+    }//end of ReadingException
 
 }//end of ReadXML

@@ -39,9 +39,9 @@ namespace ReadXml
             get
             {
                 List<xmlvalue> xmls = new List<xmlvalue>();
-                foreach (KeyValuePair<String, List<xmlvalue>> page in _xmlfiles)
+                foreach (KeyValuePair<String, List<xmlvalue>> file in _xmlfiles)
                 {
-                    xmls.AddRange(page.Value);
+                    xmls.AddRange(file.Value);
                 }
                 return xmls;
             }
@@ -75,8 +75,7 @@ namespace ReadXml
                 {
                     if (!File.Exists(xmlfile))
                     {
-                        Exception exp = new Exception(String.Format("File: {0} does not exists.", filename));
-                        throw exp;
+                        throw new Exception(String.Format("File: {0} does not exists.", filename));
                     }
                 }
                 catch (Exception exc)
@@ -98,15 +97,9 @@ namespace ReadXml
                     throw exc;
                 }
 
-                bool isaddxml = true;
                 // The duplicate check runs only after the file has parsed. A rejected file leaves
                 // _xmlfiles unchanged.
                 if (_xmlfiles.ContainsKey(filename))
-                {
-                    isaddxml = false;
-                }
-
-                if (isaddxml == false)
                 {
                     Exception exp = new Exception(String.Format("File: {0} had already in xml values.", filename));
                     _exceptions.Add(exp);
