@@ -157,14 +157,14 @@ namespace ReadXML.Logger
                     //while file size is greater than file size in MB defined in configuration file
                     while (_size > StartLogConfig.filesize * 1024L * 1024L)
                     {
-                        //incremenmt number of filecount by one and recreate new sequential file
+                        //increment number of filecount by one and recreate new sequential file
                         int _fileCount = Convert.ToInt16(_filename.Split('_')[0]); //reading count number from file name
                         _fileCount++; //incremented count
-                        var _flieSplit = _filename.Split('_').ToList(); //read file contents in list
-                        _flieSplit[0] = _fileCount.ToString(); //assign incremented count number in first item
+                        var _fileSplit = _filename.Split('_').ToList(); //read the name's parts in a list
+                        _fileSplit[0] = _fileCount.ToString(); //assign incremented count number in first item
 
                         var sb_filename = new StringBuilder(); //create stringbuilder with name of file
-                        foreach (var _item in _flieSplit)
+                        foreach (var _item in _fileSplit)
                         {
                             sb_filename.Append(_item + "_");
                         }//end of foreach

@@ -57,7 +57,7 @@ namespace ReadXML.Values
             }
 
             return _returnVal;
-        }//end of GetValue()
+        }//end of GetXmlElement()
 
         public string GetValueByXmlElementName(string name) { return GetValueByXmlElementName(name, ""); }
         public string GetValueByXmlElementName(string name, string filename)
@@ -112,7 +112,7 @@ namespace ReadXML.Values
             }//end of if
 
             return _returnVal;
-        }//end of GetValueByXmlElementName(**)
+        }//end of GetNodeByXmlElementName(**)
 
         public xmlvalue GetNodeByXmlElementNameWithChild(string name) { return GetNodeByXmlElementNameWithChild(name, ""); }
         /// <summary>

@@ -40,4 +40,4 @@ namespace ReadXML.Logger.Configuration
 
     }//end of LoggerElement
 
-}//end of ReadXML.LoggerXMLConfiguration
+}//end of ReadXML.Logger.Configuration
