@@ -71,7 +71,7 @@ namespace ReadXml.Logger
                 ))
                 { }
 
-                /// Writting log to the file that has been dynamically created.
+                // Writing log to the file that has been dynamically created.
                 using (StreamWriter logWriter = new StreamWriter(StartLogConfig.logfilepath + @"\" + realLogfile, true))
                 {
                     logWriter.WriteLine(mainMessage.ToString());
@@ -116,7 +116,7 @@ namespace ReadXml.Logger
                 // The numeric prefix is what the size check increments; without rollover this
                 // branch is skipped and the plain configured name is used.
                 _logfile = "1_" + _logfile;
-                /// Finding logfile for its size.
+                // Finding logfile for its size.
                 try
                 {
                     FileInfo _fi = new FileInfo(StartLogConfig.logfilepath + @"\" + _logfile);
@@ -129,13 +129,13 @@ namespace ReadXml.Logger
                     {
                         int _number = Convert.ToInt16(_logfile.Split('_')[0]);
                         _number++;
-                        List<string> dt = _logfile.Split('_').ToList();
+                        List<string> nameParts = _logfile.Split('_').ToList();
 
-                        dt[0] = _number.ToString();
+                        nameParts[0] = _number.ToString();
 
                         StringBuilder sb = new StringBuilder();
 
-                        foreach (string s in dt)
+                        foreach (string s in nameParts)
                         {
                             sb.Append(s + "_");
                         }

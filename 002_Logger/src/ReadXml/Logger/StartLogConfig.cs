@@ -25,7 +25,7 @@ namespace ReadXml.Logger
             filesize = XmlLoggerConfiguration.Settings.LogConfig.FileSize;
             rolldaily = XmlLoggerConfiguration.Settings.LogConfig.RollDaily;
 
-            /// Making sure that the log directory exists.
+            // Making sure that the log directory exists.
             if (!Directory.Exists(AppDomain.CurrentDomain.BaseDirectory + logfolder))
             {
                 Directory.CreateDirectory(AppDomain.CurrentDomain.BaseDirectory + logfolder);

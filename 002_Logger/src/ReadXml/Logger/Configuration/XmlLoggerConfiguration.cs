@@ -8,7 +8,7 @@ namespace ReadXml.Logger.Configuration
         /// Read once when the type is first touched; if the "xmllogger" section is absent this is
         /// null and every Settings member access throws.
         /// </summary>
-        private static XmlLoggerConfiguration _loggerConfig = ((XmlLoggerConfiguration)ConfigurationManager.GetSection("xmllogger"));
+        private static XmlLoggerConfiguration _loggerConfig = (XmlLoggerConfiguration)ConfigurationManager.GetSection("xmllogger");
 
         public static XmlLoggerConfiguration Settings
         {
