@@ -106,50 +106,50 @@ namespace ReadXml
                     throw exp;
                 }
 
-                    try
+                try
+                {
+                    // _xml is reset on every call, so it only ever holds the root of the most
+                    // recently loaded file; the lock keeps two calls from sharing it.
+                    _xml = new xmlvalue();
+                    _xml.Name = xmldoc.DocumentElement.Name;
+                    _xml.Value = xmldoc.DocumentElement.Value;
+                    // Inner text and XML come from the whole document, not just the root element.
+                    _xml.innerText = xmldoc.InnerText;
+                    _xml.innerXml = xmldoc.InnerXml;
+
+                    if (xmldoc.DocumentElement.HasAttributes)
                     {
-                        // _xml is reset on every call, so it only ever holds the root of the most
-                        // recently loaded file; the lock keeps two calls from sharing it.
-                        _xml = new xmlvalue();
-                        _xml.Name = xmldoc.DocumentElement.Name;
-                        _xml.Value = xmldoc.DocumentElement.Value;
-                        // Inner text and XML come from the whole document, not just the root element.
-                        _xml.innerText = xmldoc.InnerText;
-                        _xml.innerXml = xmldoc.InnerXml;
-
-                        if (xmldoc.DocumentElement.HasAttributes)
+                        foreach (XmlAttribute at in xmldoc.DocumentElement.Attributes)
                         {
-                            foreach (XmlAttribute at in xmldoc.DocumentElement.Attributes)
-                            {
-                                _xml.AddAttribute(at.Name, at.Value);
-                            }
+                            _xml.AddAttribute(at.Name, at.Value);
                         }
-
-                        if (xmldoc.DocumentElement.HasChildNodes)
-                        {
-                            foreach (XmlNode node in xmldoc.DocumentElement.ChildNodes)
-                            {
-                                _xml.AddChild(AddNodes(node));
-                            }
-                        }
-
-                        // A fresh list is needed so that the list stored under the previous file name
-                        // is not appended to.
-                        _xmls = new List<xmlvalue>();
-
-                        // This flattens the tree depth-first with the parent before its children, root
-                        // first. Searches return the first match in this order.
-                        MakeXmlList();
-
-                        // The entry is added only after the tree is fully built, so a failure part-way
-                        // stores nothing for this file.
-                        _xmlfiles.Add(filename, _xmls);
                     }
-                    catch (Exception exc)
+
+                    if (xmldoc.DocumentElement.HasChildNodes)
                     {
-                        _exceptions.Add(exc);
-                        throw exc;
+                        foreach (XmlNode node in xmldoc.DocumentElement.ChildNodes)
+                        {
+                            _xml.AddChild(AddNodes(node));
+                        }
                     }
+
+                    // A fresh list is needed so that the list stored under the previous file name
+                    // is not appended to.
+                    _xmls = new List<xmlvalue>();
+
+                    // This flattens the tree depth-first with the parent before its children, root
+                    // first. Searches return the first match in this order.
+                    MakeXmlList();
+
+                    // The entry is added only after the tree is fully built, so a failure part-way
+                    // stores nothing for this file.
+                    _xmlfiles.Add(filename, _xmls);
+                }
+                catch (Exception exc)
+                {
+                    _exceptions.Add(exc);
+                    throw exc;
+                }
             }
         }
 
